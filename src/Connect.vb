@@ -61,6 +61,7 @@ Public Class Connect
                 ' PasteFace reads the clipboard, so SetDataObject must come first; this overwrites
                 ' the user's clipboard.
                 .PasteFace()
+                tForm.Dispose()
 
                 ' Must match the Tag searched by FindControl above, or every start adds another
                 ' button.

@@ -104,6 +104,7 @@ Public Class frmSecurAttachUI
             Else
                 keyVal = objAllowedVal.ToString
             End If
+            regkey.Close()
         End With
         'Convert the current definition into the pieces that are checked.
         loadListBox(keyVal)
@@ -290,7 +291,7 @@ Public Class frmSecurAttachUI
     Private Sub btnApplyChanges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnApplyChanges.Click
         applyChanges()
         MessageBox.Show("Changes have been applied.  You must close/re-open Outlook" & vbCrLf & _
-                "for the changes to take effect.", "SecurAttach", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                "for the changes to take effect.", "SecurAttach", MessageBoxButtons.OK, MessageBoxIcon.Information)
         ' Apply is disabled after a successful write, so Close does not ask to save again.
         btnApplyChanges.Enabled = False
     End Sub
@@ -326,25 +327,30 @@ Public Class frmSecurAttachUI
             regkey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\10.0\Outlook\Security", True)
             ' We will assume that Outlook 2000 or better is installed.
             regkey.SetValue("Level1Remove", newDef.ToString)
+            regkey.Close()
 
             ' Handle the Office 2000 definition - only if it exists.
             regkey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\9.0", False)
             If Not regkey Is Nothing Then
+                regkey.Close()
                 regkey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\9.0\Outlook\Security", True)
                 If regkey Is Nothing Then
                     regkey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Office\9.0\Outlook\Security")
                 End If
                 regkey.SetValue("Level1Remove", newDef.ToString)
+                regkey.Close()
             End If
 
             ' Handle the Office 2003 definition - only if it exists.
             regkey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\11.0", False)
             If Not regkey Is Nothing Then
+                regkey.Close()
                 regkey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\11.0\Outlook\Security", True)
                 If regkey Is Nothing Then
                     regkey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Office\11.0\Outlook\Security")
                 End If
                 regkey.SetValue("Level1Remove", newDef.ToString)
+                regkey.Close()
             End If
         End With
     End Function
