@@ -34,18 +34,18 @@ Public Class Connect
         ' Nothing.
         On Error Resume Next
 
-        Dim barBarBars As Microsoft.Office.Core.CommandBars = _
+        Dim oCommandBars As Microsoft.Office.Core.CommandBars = _
              applicationObject.ActiveExplorer.CommandBars
 
-        Dim barBar As Microsoft.Office.Core.CommandBar = barBarBars.Item("Standard")
+        Dim oStandardBar As Microsoft.Office.Core.CommandBar = oCommandBars.Item("Standard")
 
         'tests whether toolbar button has been deleted
-        MyButton = CType(barBar.FindControl(, , "SecurAttachButton", , ), CommandBarButton)
+        MyButton = CType(oStandardBar.FindControl(, , "SecurAttachButton", , ), CommandBarButton)
 
         If MyButton Is Nothing Then
 
             'add to standard toolbar
-            MyButton = CType(barBar.Controls.Add(1), _
+            MyButton = CType(oStandardBar.Controls.Add(1), _
                      CommandBarButton)
 
             'set properties and icon
@@ -76,8 +76,8 @@ Public Class Connect
         End If
 
         'release objects
-        barBar = Nothing
-        barBarBars = Nothing
+        oStandardBar = Nothing
+        oCommandBars = Nothing
 
     End Sub
     Public Sub OnDisconnection(ByVal RemoveMode As Extensibility.ext_DisconnectMode, ByRef custom As System.Array) Implements Extensibility.IDTExtensibility2.OnDisconnection
