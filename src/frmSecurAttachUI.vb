@@ -376,7 +376,7 @@ Public Class frmSecurAttachUI
         System.Diagnostics.Process.Start("http://www.galdatra-inc.example/samiksoftware/default.asp?pg=securattach_support.asp")
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGaldatraWeb.Click
+    Private Sub btnGaldatraWeb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGaldatraWeb.Click
         System.Diagnostics.Process.Start("http://software.galdatra-inc.example/")
     End Sub
 
