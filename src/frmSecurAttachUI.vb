@@ -212,7 +212,7 @@ Public Class frmSecurAttachUI
 
         'This function gives us a way to find out which values has already been blocked
         'since we don't want to re-block them.
-        Dim allowedArray As New ArrayList()
+        Dim allowedArray As ArrayList
         allowedArray = getArrayListFromArray(a)
 
         ' Only these extensions are listed. Any other entry already in Level1Remove is not shown,
